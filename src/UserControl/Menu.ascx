@@ -1,0 +1,2 @@
+<%@ Control AutoEventWireup="false" CodeBehind="Menu.ascx.vb" Inherits="UserControl_Menu" %>
+<div class="menu"></div>
