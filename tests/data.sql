@@ -1,4 +1,4 @@
--- Test data: role 2 has permission 15119, role 3 none; batches around this month and one in March of last year
+-- Test data: role 2 has permission 15119, role 3 none; batches around this month and around March 1-10 of last year
 DELETE FROM staffpermission; DELETE FROM shop_data; DELETE FROM staffroleshop; DELETE FROM formatparam; DELETE FROM requestbatch;
 INSERT INTO staffpermission VALUES (2, 15119), (3, 100);
 INSERT INTO shop_data VALUES (1, 'Head office'), (2, 'Branch');
