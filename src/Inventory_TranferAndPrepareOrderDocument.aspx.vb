@@ -454,8 +454,8 @@ Partial Class Inventory_TranferAndPrepareOrderDocument
 
         'Check Date search
         If CDbl(RdoDocs_DdlYear.SelectedValue) > -1 And CDbl(RdoDocs_DdlMonth.SelectedValue) > -1 And CDbl(RdoDocs_DdlDay.SelectedValue) > -1 And CDbl(RdoDues_DdlYear.SelectedValue) > -1 And CDbl(RdoDues_DdlMonth.SelectedValue) > -1 And CDbl(RdoDues_DdlDay.SelectedValue) > -1 Then
-            DocsDate = New Date(CInt(RdoDocs_DdlYear.SelectedValue), CInt(RdoDocs_DdlMonth.SelectedValue), CInt(RdoDocs_DdlDay.SelectedValue))
-            DuesDate = New Date(CInt(RdoDues_DdlYear.SelectedValue), CInt(RdoDues_DdlMonth.SelectedValue), CInt(RdoDues_DdlDay.SelectedValue))
+            DocsDate = New Date(CInt(RdoDocs_DdlYear.SelectedValue), CInt(RdoDocs_DdlMonth.SelectedValue), Math.Min(CInt(RdoDocs_DdlDay.SelectedValue), Date.DaysInMonth(CInt(RdoDocs_DdlYear.SelectedValue), CInt(RdoDocs_DdlMonth.SelectedValue))))
+            DuesDate = New Date(CInt(RdoDues_DdlYear.SelectedValue), CInt(RdoDues_DdlMonth.SelectedValue), Math.Min(CInt(RdoDues_DdlDay.SelectedValue), Date.DaysInMonth(CInt(RdoDues_DdlYear.SelectedValue), CInt(RdoDues_DdlMonth.SelectedValue))))
             'doc_type, doc_status, start_date, end_date
             SearchDocument(Me.pageDocumentTypeID, 1, DocsDate, DuesDate)
         End If

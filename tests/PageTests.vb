@@ -45,12 +45,13 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Sub SearchListsPostedRangeWithItsEndDayAndMinusOneLeavesTable()
+    Sub SearchListsPostedRangeWithItsEndDayDay31AsMonthEndAndMinusOneLeavesTable()
         Dim query As String = "&LangID=2&StaffRoleID=2&DocumentTypeID=17"
         Dim html As String = GetPage(query)
         Dim lastYear As String = CStr(Now.Year - 1)
         Assert.Equal({"21", "22"}, Batches(Search(html, query, {"1", "3", lastYear}, {"10", "3", lastYear})))
         Assert.Equal({"11", "12"}, Batches(Search(html, query, {"1", "3", lastYear}, {"-1", "3", lastYear})))
+        Assert.Equal({"21", "22"}, Batches(Search(html, query, {"31", "2", lastYear}, {"10", "3", lastYear})))
     End Sub
 
     <Fact>
