@@ -427,13 +427,13 @@ Partial Class Inventory_TranferAndPrepareOrderDocument
                 End If
 
                 'sequence
-                strQuery.Append("<td style=""text-align:center;"">" & CStr(i + 1) & ".</td>")
+                strQuery.Append("<td style=""text-align:center;"">" & (i + 1) & ".</td>")
 
                 'document number
-                strQuery.Append("<td><a href=""#"" onclick=""javascript:window.parent.opener.document.location.href='" & url & "&DocumentID=" & CStr(objData(i).DocumentBatchID) & "&DocumentShopID=" & CStr(objData(i).DocumentShopID) & "&OldDocumentID=0&OldDocumentShopID=0&chk=" & strChk & pms_url & "';window.close();"">" & HttpUtility.HtmlEncode(objData(i).BatchNumber) & "</a></td>")
+                strQuery.Append("<td><a href=""#"" onclick=""javascript:window.parent.opener.document.location.href='" & url & "&DocumentID=" & objData(i).DocumentBatchID & "&DocumentShopID=" & objData(i).DocumentShopID & "&OldDocumentID=0&OldDocumentShopID=0&chk=" & strChk & pms_url & "';window.close();"">" & HttpUtility.HtmlEncode(objData(i).BatchNumber) & "</a></td>")
 
                 'document date
-                strQuery.Append("<td>" & CStr(objData(i).BatchDate) & "</td>")
+                strQuery.Append("<td>" & objData(i).BatchDate & "</td>")
 
                 'remark
                 strQuery.Append("<td>" & HttpUtility.HtmlEncode(objData(i).BatchNote) & "</td>")
