@@ -45,7 +45,7 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Sub SearchListsPostedRangeWithItsEndDayDay31AsMonthEndAndMinusOneLeavesTable()
+    Sub SearchListsPostedRangeTakesDay31AsMonthEndAndMinusOneLeavesTable()
         Dim query As String = "&LangID=2&StaffRoleID=2&DocumentTypeID=17"
         Dim html As String = GetPage(query)
         Dim lastYear As String = CStr(Now.Year - 1)
